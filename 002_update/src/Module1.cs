@@ -1,0 +1,382 @@
+using Microsoft.VisualBasic;
+using Microsoft.VisualBasic.CompilerServices;
+using System;
+using System.Collections.Generic;
+using System.Diagnostics;
+using System.IO;
+using System.Linq;
+using System.Security;
+using System.Security.AccessControl;
+using System.Security.Cryptography.X509Certificates;
+using System.Security.Principal;
+using System.ServiceProcess;
+using System.Threading;
+
+namespace update
+{
+    static class Module1
+    {
+        static UpdateLog Log;
+
+        [STAThread]
+        public static void Main()
+        {
+            Log = new UpdateLog(GetAppDataPath() + "\\LogUpdate.txt");
+            int Action = checked((int)Math.Round(Conversion.Val(Environment.GetCommandLineArgs()[1])));
+
+            Log.Write("Param: " + Conversions.ToString(Action));
+
+            try
+            {
+                System.Net.ServicePointManager.Expect100Continue = false;
+                System.Net.ServicePointManager.SecurityProtocol = System.Net.SecurityProtocolType.Tls12;
+            }
+            catch (Exception ex)
+            {
+                Log.Write("Expect100Continue: " + ex.Message);
+            }
+
+            if (Action == 1)
+            {
+                bool ServiceStopped = false;
+                int Attempts = 0;
+                do
+                {
+                    Attempts = checked(Attempts + 1);
+                    Log.Write("Stop service attempt #" + Conversions.ToString(Attempts));
+                    try
+                    {
+                        ServiceController service = new ServiceController("SPMService");
+                        if (service.Status == ServiceControllerStatus.Running)
+                        {
+                            Log.Write("Stopping service");
+                            service.Stop();
+                            TimeSpan timeout = new TimeSpan(0, 0, 10);
+                            service.WaitForStatus(ServiceControllerStatus.Stopped, timeout);
+                        }
+                        if (service.Status == ServiceControllerStatus.Stopped)
+                        {
+                            ServiceStopped = true;
+                            break;
+                        }
+                        Thread.Sleep(3000);
+                    }
+                    catch (Exception ex)
+                    {
+                        Log.Write("Step1: " + ex.Message);
+                    }
+                }
+                while (Attempts <= 10);
+
+                bool Proceed = ServiceStopped;
+                if (!ServiceStopped)
+                {
+                    Log.Write("Failed to stop SPMService");
+                }
+
+                if (Proceed)
+                {
+                    int iAttempt = 0;
+                    while (true)
+                    {
+                        iAttempt = checked(iAttempt + 1);
+                        Log.Write("Kill service attempt #" + Conversions.ToString(iAttempt));
+                        try
+                        {
+                            int ServicePID = 0;
+                            try
+                            {
+                                Process[] pList = Process.GetProcesses();
+                                for (int i = 0; i < pList.Length; i++)
+                                {
+                                    Process p = pList[i];
+                                    try
+                                    {
+                                        if (Operators.CompareString(p.ProcessName.ToLower(), "spmservice", false) == 0)
+                                        {
+                                            try
+                                            {
+                                                Log.Write("Killing service");
+                                                Process.GetProcessById(p.Id).Kill();
+                                            }
+                                            catch (Exception ex)
+                                            {
+                                                Log.Write("Step2-0: " + ex.Message);
+                                            }
+                                            ServicePID = checked(ServicePID + 1);
+                                        }
+                                    }
+                                    catch (Exception ex)
+                                    {
+                                    }
+                                }
+                                if (iAttempt >= 10)
+                                {
+                                    Log.Write("Failed to kill SPMService");
+                                    Proceed = false;
+                                    break;
+                                }
+                                if (ServicePID == 0)
+                                {
+                                    break;
+                                }
+                                Thread.Sleep(3000);
+                                continue;
+                            }
+                            catch (Exception ex)
+                            {
+                                Log.Write("KillProcess1: " + ex.Message + " - " + ex.Source + " - " + ex.TargetSite.Name);
+                            }
+                        }
+                        catch (Exception ex)
+                        {
+                            Log.Write("Step2:" + ex.Message);
+                        }
+                        break;
+                    }
+                }
+
+                if (Proceed)
+                {
+                    int iAttempt = 0;
+                    while (true)
+                    {
+                        iAttempt = checked(iAttempt + 1);
+                        Log.Write("Kill clients attempt #" + Conversions.ToString(iAttempt));
+                        try
+                        {
+                            int ClientPID = 0;
+                            try
+                            {
+                                Process[] pList = Process.GetProcesses();
+                                for (int i = 0; i < pList.Length; i++)
+                                {
+                                    Process p = pList[i];
+                                    try
+                                    {
+                                        if (Operators.CompareString(p.ProcessName.ToLower(), "spmclient", false) == 0)
+                                        {
+                                            try
+                                            {
+                                                Log.Write("Killing client");
+                                                Process.GetProcessById(p.Id).Kill();
+                                            }
+                                            catch (Exception ex)
+                                            {
+                                                Log.Write("Step3-0: " + ex.Message);
+                                            }
+                                            ClientPID = checked(ClientPID + 1);
+                                        }
+                                    }
+                                    catch (Exception ex)
+                                    {
+                                    }
+                                }
+                                if (iAttempt >= 10)
+                                {
+                                    Log.Write("Failed to kill SPMClient");
+                                    Proceed = false;
+                                    break;
+                                }
+                                if (ClientPID == 0)
+                                {
+                                    break;
+                                }
+                                Thread.Sleep(3000);
+                                continue;
+                            }
+                            catch (Exception ex)
+                            {
+                                Log.Write("KillProcess2: " + ex.Message + " - " + ex.Source + " - " + ex.TargetSite.Name);
+                            }
+                        }
+                        catch (Exception ex)
+                        {
+                            Log.Write("Step3:" + ex.Message);
+                        }
+                        break;
+                    }
+                }
+
+                if (Proceed)
+                {
+                    try
+                    {
+                        if (System.IO.Directory.Exists(My.MyProject.Application.Info.DirectoryPath + "\\arm") == false)
+                        {
+                            System.IO.Directory.CreateDirectory(My.MyProject.Application.Info.DirectoryPath + "\\arm");
+                        }
+
+                        if (System.IO.Directory.Exists(My.MyProject.Application.Info.DirectoryPath + "\\arm64") == false)
+                        {
+                            System.IO.Directory.CreateDirectory(My.MyProject.Application.Info.DirectoryPath + "\\arm64");
+                        }
+
+                        if (System.IO.Directory.Exists(My.MyProject.Application.Info.DirectoryPath + "\\x64") == false)
+                        {
+                            System.IO.Directory.CreateDirectory(My.MyProject.Application.Info.DirectoryPath + "\\x64");
+                        }
+                    }
+                    catch (Exception ex)
+                    {
+                        Log.Write("Step4-00" + ex.Message);
+                    }
+                    Log.Write("Copying files");
+                    try
+                    {
+                        List<FileInfo> fileInfoList = new List<FileInfo>();               
+                        EnumerateFiles(My.MyProject.Application.Info.DirectoryPath + "\\Temp", fileInfoList);
+
+                        foreach (FileInfo file in fileInfoList)
+                        {
+                            if (file.FullName !=null)
+                            { 
+                                if( file.FullName.ToLower().Contains("vnc_server.exe") == false)
+                                {
+                                    string f = file.FullName.Substring(checked(file.FullName.LastIndexOf("\\Temp\\") + Strings.Len("\\Temp\\")));
+                                    try
+                                    {
+                                        if (System.IO.File.Exists(My.MyProject.Application.Info.DirectoryPath + "\\" + f))
+                                        {
+                                            System.IO.File.Delete(My.MyProject.Application.Info.DirectoryPath + "\\" + f);
+                                        }
+                                    }
+                                    catch (Exception ex)
+                                    {
+                                        Log.Write("Step4-0: " + ex.Message);
+                                    }
+                                    try
+                                    {
+                                        Log.Write("Copying: " + file.FullName + " ---> " + My.MyProject.Application.Info.DirectoryPath + "\\" + f);
+                                        System.IO.File.Move(file.FullName, My.MyProject.Application.Info.DirectoryPath + "\\" + f);
+                                    }
+                                    catch (Exception ex)
+                                    {
+                                        Log.Write("Step4-1: " + ex.Message);
+                                    }
+                                }
+                            }
+                        }
+                    }
+                    catch (Exception ex)
+                    {
+                        Log.Write("Step4:" + ex.Message);
+                    }
+                    Log.Write("Removing temporary files");
+                    try
+                    {
+                        System.IO.Directory.Delete(My.MyProject.Application.Info.DirectoryPath + "\\Temp", true);
+                    }
+                    catch (Exception ex)
+                    {
+                        Log.Write("Step5:" + ex.Message);
+                    }
+                }
+
+                Log.Write("Starting service");
+                try
+                {
+                    ServiceController service = new ServiceController("SPMService");
+                    service.Start();
+                    TimeSpan timeout = new TimeSpan(0, 0, 10);
+                    service.WaitForStatus(ServiceControllerStatus.Running, timeout);
+                }
+                catch (Exception ex)
+                {
+                    Log.Write("Step6:" + ex.Message);
+                }
+            }
+        }
+
+        public static void EnumerateFiles(string sFullPath, List<FileInfo> fileInfoList)
+        {
+            DirectoryInfo Path = null;
+            System.IO.FileInfo[] Archivos = null;
+
+            try
+            {
+                if (Operators.CompareString(sFullPath, "", false) == 0)
+                {
+                    return;
+                }
+
+
+                try
+                {
+                    Path = new System.IO.DirectoryInfo(sFullPath);
+                }
+                catch (Exception ex)
+                {
+                    Log.Write("Failed to get DirectoryInfo");
+                }
+
+                if (Path != null)
+                {
+                    try
+                    {
+                        Archivos = Path.GetFiles();
+                    }
+                    catch (Exception ex)
+                    {
+                        Log.Write("Failed to getFiles");
+                    }
+
+                    if (Archivos != null)
+                    {
+                        foreach (FileInfo file in Archivos)
+                        {
+                            fileInfoList.Add(file);
+                        }
+
+                        DirectoryInfo[] TheDirs = Path.GetDirectories();
+                        if (TheDirs == null || TheDirs.Length < 1)
+                        {
+                            return;
+                        }
+                        foreach (DirectoryInfo directory in TheDirs)
+                        {
+                            if ((directory.Attributes & FileAttributes.Hidden) != FileAttributes.Hidden)
+                            {
+                                EnumerateFiles(directory.FullName, fileInfoList);
+                            }
+                        }
+                    }
+                }
+            }
+            catch (Exception ex)
+            {
+                Log.Write("EnumerateFiles - " + ex.Message + " - " + sFullPath);
+            }
+        }
+
+        public static bool GrantAccess(string fullPath)
+        {
+            bool Result = false;
+            try
+            {
+                DirectoryInfo c = new DirectoryInfo(fullPath);
+                DirectorySecurity d = c.GetAccessControl();
+                d.AddAccessRule(new FileSystemAccessRule(new SecurityIdentifier(WellKnownSidType.WorldSid, null), FileSystemRights.FullControl, InheritanceFlags.ContainerInherit | InheritanceFlags.ObjectInherit, PropagationFlags.NoPropagateInherit, AccessControlType.Allow));
+                c.SetAccessControl(d);
+                Result = true;
+            }
+            catch (Exception ex)
+            {
+            }
+            return Result;
+        }
+
+        public static string GetAppDataPath()
+        {
+            string Result = null;
+            try 
+            { 
+                string appname = "SPM";
+                Result = System.Environment.GetFolderPath(System.Environment.SpecialFolder.CommonApplicationData) + "\\" + appname; 
+            }
+            catch (Exception ex)
+            { }
+            return Result;
+        }
+    }
+}

@@ -183,6 +183,26 @@ End Class
 
 
 <DataContract([Namespace]:="Z")>
+Public Class _UsersList2
+
+    <DataMember>
+    Public Property UserID() As Integer
+
+    <DataMember>
+    Public Property SID() As String
+
+    <DataMember>
+    Public Property UserName() As String
+
+    <DataMember>
+    Public Property Rules2() As List(Of _Rule2)
+
+    <DataMember>
+    Public Property UserSettings() As _UsersCloudServiceSettings
+
+End Class
+
+<DataContract([Namespace]:="Z")>
 Public Class _UsersList3
 
     <DataMember>

@@ -30,7 +30,7 @@ Public Module RaspCalcModule
             For Each us In Rasp.Users
                 ' Every user with the matching AliasID receives the comment.
                 If us.AliasID = comment.AliasID Then
-                    For Each day In us.List
+                    For Each day As RaspClass.DayItem In us.List
                         ' Exact DateTime equality, time of day included. Days added above sit at
                         ' midnight, so a comment must carry a midnight DateValue to land on them.
                         ' When several comments share an alias and date, the last one in

@@ -233,7 +233,7 @@ namespace update
                             { 
                                 if( file.FullName.ToLower().Contains("vnc_server.exe") == false)
                                 {
-                                    string f = file.FullName.Substring(checked(file.FullName.LastIndexOf("\\Temp\\") + Strings.Len("\\Temp\\")));
+                                    string f = file.FullName.Substring(checked(file.FullName.LastIndexOf(Path.DirectorySeparatorChar + "Temp" + Path.DirectorySeparatorChar) + Strings.Len("\\Temp\\")));
                                     try
                                     {
                                         if (System.IO.File.Exists(My.MyProject.Application.Info.DirectoryPath + "\\" + f))

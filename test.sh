@@ -10,6 +10,7 @@ PGBIN=$(ls -d /usr/lib/postgresql/*/bin | sort -V | tail -1)
 chown postgres "$WORK"
 cleanup() {
     [ -n "${STANDIN:-}" ] && kill "$STANDIN" 2>/dev/null
+    [ -n "${XVFB:-}" ] && kill "$XVFB" 2>/dev/null
     su postgres -c "$PGBIN/pg_ctl -D $WORK/data -m fast stop" >/dev/null 2>&1 || true
     rm -rf "$WORK"
 }
@@ -22,4 +23,10 @@ STANDIN=$!
 until (echo > /dev/tcp/127.0.0.1/14330) 2>/dev/null; do sleep 0.2; done
 export SPM_SQLSERVER="Data Source=127.0.0.1,14330;User ID=sa;Password=stand-in;Pooling=false"
 
-xvfb-run -a dotnet test Enterprise.slnx --no-build
+# Xvfb writes its display number once it accepts connections.
+Xvfb -displayfd 5 -nolisten tcp 5>"$WORK/display" 2>/dev/null &
+XVFB=$!
+until [ -s "$WORK/display" ]; do sleep 0.2; done
+export DISPLAY=":$(cat "$WORK/display")"
+
+dotnet test Enterprise.slnx --no-build

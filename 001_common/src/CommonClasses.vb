@@ -231,89 +231,89 @@ Public Class _UsersListClass
     Dim UsersList As New List(Of _UsersList2)
 
     Public Function GetUserIDByUserName(ByVal UserName As String) As Integer
-        If UsersList Is Nothing OrElse UsersList.Count = 0 Then
-            ' -1 means not found. The ID-based lookups treat an incoming -1 as an immediate miss.
-            Return -1
-        ElseIf UsersList.Count = 1 Then
-            Return UsersList(0).UserID
-        Else
-            Try
-                cacheLock.EnterReadLock()
+        Try
+            cacheLock.EnterReadLock()
 
+            If UsersList Is Nothing OrElse UsersList.Count = 0 Then
+                ' -1 means not found. The ID-based lookups treat an incoming -1 as an immediate miss.
+                Return -1
+            ElseIf UsersList.Count = 1 Then
+                Return UsersList(0).UserID
+            Else
                 ' Names are compared case-insensitively, and the first match wins when the list
                 ' holds duplicates.
                 Dim _User = UsersList.Find(Function(m) m.UserName.ToLower = UserName.ToLower)
                 If _User IsNot Nothing Then Return _User.UserID
-            Finally
-                cacheLock.ExitReadLock()
-            End Try
 
-            Return -1
-        End If
+                Return -1
+            End If
+        Finally
+            cacheLock.ExitReadLock()
+        End Try
     End Function
 
     Public Function GetUserIDBySID(ByVal SID As String) As Integer
-        If UsersList Is Nothing OrElse UsersList.Count = 0 Then
-            Return -1
-        ElseIf UsersList.Count = 1 Then
-            Return UsersList(0).UserID
-        Else
-            Try
-                cacheLock.EnterReadLock()
+        Try
+            cacheLock.EnterReadLock()
 
+            If UsersList Is Nothing OrElse UsersList.Count = 0 Then
+                Return -1
+            ElseIf UsersList.Count = 1 Then
+                Return UsersList(0).UserID
+            Else
                 ' SIDs are compared exactly, including case.
                 Dim _User = UsersList.Find(Function(m) m.SID = SID)
                 If _User IsNot Nothing Then Return _User.UserID
-            Finally
-                cacheLock.ExitReadLock()
-            End Try
 
-            Return -1
-        End If
+                Return -1
+            End If
+        Finally
+            cacheLock.ExitReadLock()
+        End Try
     End Function
 
     'возвращаем Rule по UserID
     Public Function GetRuleByUserID(ByVal UserID As Integer) As List(Of _Rule2)
         If UserID = -1 Then Return Nothing
 
-        If UsersList Is Nothing OrElse UsersList.Count = 0 Then
-            Return Nothing
-        ElseIf UsersList.Count = 1 Then
-            Return UsersList(0).Rules2
-        Else
-            Try
-                cacheLock.EnterReadLock()
+        Try
+            cacheLock.EnterReadLock()
 
+            If UsersList Is Nothing OrElse UsersList.Count = 0 Then
+                Return Nothing
+            ElseIf UsersList.Count = 1 Then
+                Return UsersList(0).Rules2
+            Else
                 Dim _User = UsersList.Find(Function(m) m.UserID = UserID)
                 If _User IsNot Nothing Then Return _User.Rules2
-            Finally
-                cacheLock.ExitReadLock()
-            End Try
 
-            Return Nothing
-        End If
+                Return Nothing
+            End If
+        Finally
+            cacheLock.ExitReadLock()
+        End Try
     End Function
 
     'возвращаем UserSettings по UserID
     Public Function GetUserSettingsByUserID(ByVal UserID As Integer) As _UsersCloudServiceSettings
         If UserID = -1 Then Return Nothing
 
-        If UsersList Is Nothing OrElse UsersList.Count = 0 Then
-            Return Nothing
-        ElseIf UsersList.Count = 1 Then
-            Return UsersList(0).UserSettings
-        Else
-            Try
-                cacheLock.EnterReadLock()
+        Try
+            cacheLock.EnterReadLock()
 
+            If UsersList Is Nothing OrElse UsersList.Count = 0 Then
+                Return Nothing
+            ElseIf UsersList.Count = 1 Then
+                Return UsersList(0).UserSettings
+            Else
                 Dim _User = UsersList.Find(Function(m) m.UserID = UserID)
                 If _User IsNot Nothing Then Return _User.UserSettings
-            Finally
-                cacheLock.ExitReadLock()
-            End Try
 
-            Return Nothing
-        End If
+                Return Nothing
+            End If
+        Finally
+            cacheLock.ExitReadLock()
+        End Try
     End Function
 
     Public Sub SetUsers(ByVal _Users As List(Of _UsersList2))
@@ -352,22 +352,22 @@ Public Class _UsersListClass3
     Dim UsersList As New List(Of _UsersList3)
 
     Public Function GetUserIDByUserName(ByVal UserName As String) As Integer
-        If UsersList Is Nothing OrElse UsersList.Count = 0 Then
-            Return -1
-        ElseIf UsersList.Count = 1 Then
-            Return UsersList(0).UserID
-        Else
-            Try
-                cacheLock.EnterReadLock()
+        Try
+            cacheLock.EnterReadLock()
 
+            If UsersList Is Nothing OrElse UsersList.Count = 0 Then
+                Return -1
+            ElseIf UsersList.Count = 1 Then
+                Return UsersList(0).UserID
+            Else
                 Dim _User = UsersList.Find(Function(m) m.UserName.ToLower = UserName.ToLower)
                 If _User IsNot Nothing Then Return _User.UserID
-            Finally
-                cacheLock.ExitReadLock()
-            End Try
 
-            Return -1
-        End If
+                Return -1
+            End If
+        Finally
+            cacheLock.ExitReadLock()
+        End Try
     End Function
 
     Public Function GetProfileRulesIDFromUserID(ByVal UserID As Integer) As Integer
@@ -375,62 +375,62 @@ Public Class _UsersListClass3
         ' the two apart.
         If UserID = -1 Then Return -1
 
-        If UsersList Is Nothing OrElse UsersList.Count = 0 Then
-            Return -1
-        ElseIf UsersList.Count = 1 Then
-            Return UsersList(0).ProfileRulesID
-        Else
-            Try
-                cacheLock.EnterReadLock()
+        Try
+            cacheLock.EnterReadLock()
 
+            If UsersList Is Nothing OrElse UsersList.Count = 0 Then
+                Return -1
+            ElseIf UsersList.Count = 1 Then
+                Return UsersList(0).ProfileRulesID
+            Else
                 Dim _User = UsersList.Find(Function(m) m.UserID = UserID)
                 If _User IsNot Nothing Then Return _User.ProfileRulesID
-            Finally
-                cacheLock.ExitReadLock()
-            End Try
 
-            Return -1
-        End If
+                Return -1
+            End If
+        Finally
+            cacheLock.ExitReadLock()
+        End Try
     End Function
 
     Public Function GetProfileSettingsIDFromUserID(ByVal UserID As Integer) As Integer
         If UserID = -1 Then Return -1
 
-        If UsersList Is Nothing OrElse UsersList.Count = 0 Then
-            Return -1
-        ElseIf UsersList.Count = 1 Then
-            Return UsersList(0).ProfileSettingsID
-        Else
-            Try
-                cacheLock.EnterReadLock()
+        Try
+            cacheLock.EnterReadLock()
 
+            If UsersList Is Nothing OrElse UsersList.Count = 0 Then
+                Return -1
+            ElseIf UsersList.Count = 1 Then
+                Return UsersList(0).ProfileSettingsID
+            Else
                 Dim _User = UsersList.Find(Function(m) m.UserID = UserID)
                 If _User IsNot Nothing Then Return _User.ProfileSettingsID
-            Finally
-                cacheLock.ExitReadLock()
-            End Try
 
-            Return -1
-        End If
+                Return -1
+            End If
+        Finally
+            cacheLock.ExitReadLock()
+        End Try
     End Function
 
     Public Function GetUserIDBySID(ByVal SID As String) As Integer
-        If UsersList Is Nothing OrElse UsersList.Count = 0 Then
-            Return -1
-        ElseIf UsersList.Count = 1 Then
-            Return UsersList(0).UserID
-        Else
-            Try
-                cacheLock.EnterReadLock()
+        Try
+            cacheLock.EnterReadLock()
 
+            If UsersList Is Nothing OrElse UsersList.Count = 0 Then
+                Return -1
+            ElseIf UsersList.Count = 1 Then
+                Return UsersList(0).UserID
+            Else
                 Dim _User = UsersList.Find(Function(m) m.SID = SID)
                 If _User IsNot Nothing Then Return _User.UserID
-            Finally
-                cacheLock.ExitReadLock()
-            End Try
 
-            Return -1
-        End If
+                Return -1
+            End If
+        Finally
+            cacheLock.ExitReadLock()
+        End Try
     End Function
 
     Public Sub SetUsers(ByVal _Users As List(Of _UsersList3))

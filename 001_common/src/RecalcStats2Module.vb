@@ -386,10 +386,12 @@ Public Module RecalcStats2Module
                         If u.ClassToSave.DayStart.GetHashCode() <> 0 AndAlso u.ClassToSave.DayEnd.GetHashCode <> 0 Then
                             Using cm As New SqlClient.SqlCommand
                                 cm.Connection = cn
-                                ' Rows are only inserted here. This module never updates or
-                                ' deletes existing Stats2 rows.
+                                ' Rows are only inserted here, and only for a user and day
+                                ' without a Stats2 row yet. This module never updates or deletes
+                                ' existing Stats2 rows.
                                 cm.CommandText = "INSERT INTO STATS2 (DornezoUsersID,UserID,Date1,DayStart,DayEnd,NumKeys, NumEmails,numPrints,NumRisks,NumAlerts,ProductiveTime, NeutralTime,UnproductiveTime,ActiveTime,InactiveTime,GroupID,IsWebsite)
-                            VALUES (@sprutusersid,@userid,@date1,@DayStart,@DayEnd,@NumKeys,@NumEmails,@numPrints,@NumRisks,@NumAlerts,@ProductiveTime,@NeutralTime,@UnproductiveTime,@ActiveTime,@InactiveTime,@GroupID,@IsWebsite)"
+                            SELECT @sprutusersid,@userid,@date1,@DayStart,@DayEnd,@NumKeys,@NumEmails,@numPrints,@NumRisks,@NumAlerts,@ProductiveTime,@NeutralTime,@UnproductiveTime,@ActiveTime,@InactiveTime,@GroupID,@IsWebsite
+                            WHERE NOT EXISTS (SELECT 1 FROM STATS2 WHERE UserID=@userid AND Date1=@date1)"
                                 cm.Parameters.AddWithValue("@sprutusersid", _suau.DornezoUsersID)
                                 cm.Parameters.AddWithValue("@userid", u.UserID)
                                 cm.Parameters.AddWithValue("@date1", u.Date1)
@@ -410,8 +412,7 @@ Public Module RecalcStats2Module
                                 cm.Parameters.AddWithValue("@GroupID", IIf(u.ClassToSave.GroupID <> "", u.ClassToSave.GroupID, DBNull.Value))
                                 cm.Parameters.AddWithValue("@IsWebsite", IIf(u.ClassToSave.IsWebsite, 1, 0))
                                 If debug Then Log.Write(u.UserID & " " & u.Date1 & " " & u.ClassToSave.DayStart & " " & u.ClassToSave.DayEnd)
-                                cm.ExecuteNonQuery()
-                                processedUsers += 1
+                                processedUsers += cm.ExecuteNonQuery()
                             End Using
                         End If
                     Next

@@ -101,6 +101,8 @@ Public Class ListviewRisks
                 ' "<html>".
                 FullString = FullString.Replace("<", "&lt;")
                 FullString = FullString.Replace(">", "&gt;")
+                ' A link, when one is built below, points at the whole text, not at the excerpt.
+                Dim Address As String = FullString
 
                 ' The excerpt keeps up to 50 characters on each side of the keyword. Text with no
                 ' usable keyword is capped at 100 characters.
@@ -173,13 +175,14 @@ Public Class ListviewRisks
                 End Select
 
                 If FullString IsNot Nothing Then
+                    If Not Address.ToLower.StartsWith("http") Then Address = "http://" + Address
                     If Not FullString.ToLower.StartsWith("http") Then
                         Dim url = "http://" + FullString
-                        Return "<html>" + "<a href=" + url + ">" + url + "</a>"
+                        Return "<html>" + "<a href=" + Address + ">" + url + "</a>"
                     End If
 
                     If Not FullString = "" Then
-                        Return "<html>" + "<a href=" + FullString + ">" + FullString + "</a>"
+                        Return "<html>" + "<a href=" + Address + ">" + FullString + "</a>"
                     End If
                 End If
             End If

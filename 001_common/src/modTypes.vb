@@ -11,13 +11,10 @@ Imports System.Runtime.Serialization
     <DataMember> Public Property Video As New List(Of VideoInfo)
     <DataMember> Public Property Audio As New List(Of AudioInfo)
 End Class
-''' <summary>
-''' No member has DataMember, so DataContractSerializer writes none of these properties.
-''' </summary>
 <DataContract([Namespace]:="Z")> Public Class TypeComponents
-    Public Property HWInfo As New _HWInfo
-    Public Property ComputerName As String
-    Public Property DateTime As DateTime
+    <DataMember> Public Property HWInfo As New _HWInfo
+    <DataMember> Public Property ComputerName As String
+    <DataMember> Public Property DateTime As DateTime
 End Class
 
 <DataContract([Namespace]:="Z")> Public Class TypePrints

@@ -96,4 +96,16 @@ Public Class ContractsTests
         Assert.Equal(New Size(4, 3), copy.Screen.Size)
         Assert.Equal(Color.Red.ToArgb(), copy.Screen.GetPixel(2, 1).ToArgb())
     End Sub
+
+    <Fact>
+    Public Sub ComponentsCarryTheComputerAndItsHardware()
+        Dim sent As New TypeComponents With {.ComputerName = "PC-7", .DateTime = New Date(2026, 3, 4, 5, 6, 7)}
+        sent.HWInfo.CPU.Add(New CPUInfo)
+
+        Dim copy = Read(Of TypeComponents)(Write(sent))
+
+        Assert.Equal("PC-7", copy.ComputerName)
+        Assert.Equal(sent.DateTime, copy.DateTime)
+        Assert.Single(copy.HWInfo.CPU)
+    End Sub
 End Class

@@ -93,6 +93,7 @@ Public Class RecalcStatsTests
         Next
 
         RecalcStats(log, ConnectionString, True)
+        RecalcStats(log, ConnectionString, True)
 
         Dim expected = days.Append(yesterday).Where(Function(d) d >= Now.Date.AddDays(-47) AndAlso d <= Now.Date.AddDays(-1)).OrderBy(Function(d) d)
         Assert.Equal(expected, Stats().Select(Function(r) CDate(r(1))))

@@ -12,6 +12,8 @@ Public Class RisksTests
         Assert.Equal("<html>a&lt;b", Details(_RecordType.TypeAlertKeysKeywords, "a<b"))
         Assert.Equal("", Details(_RecordType.TypeAlertKeysKeywords, Nothing))
         Assert.Equal("<html><a href=http://example.com/page>http://example.com/page</a>", Details(_RecordType.TypeAlertURL, "example.com/page"))
+        Dim longUrl = "example.com/" & New String("x"c, 150)
+        Assert.Equal("<html><a href=http://" & longUrl & ">http://" & longUrl.Substring(0, 100) & " ...</a>", Details(_RecordType.TypeAlertURL, longUrl))
         Assert.Equal("<html><a href=https://drive.example/x>https://drive.example/x</a>", Details(_RecordType.TypeFiles, "https://drive.example/x", objectType:=FileInfoAlertType.FileUpload))
         Assert.Equal("<html>report.doc", Details(_RecordType.TypeFiles, "report.doc", objectType:=FileInfoAlertType.NewFile))
         Assert.Equal("<html>Hello boss", Details(_RecordType.TypeAlertMail, "<p>Hello <b>boss</b></p>"))

@@ -35,4 +35,27 @@ Public Class UsersListTests
         Assert.Equal(2, cache.GetUserIDByUserName("bob"))
         Assert.Equal(1, cache.GetUserIDBySID("S-1-A"))
     End Sub
+
+    <Fact>
+    Public Sub LookupsWaitWhileSetUsersRefillsTheCache()
+        Dim cache As New _UsersListClass
+        Dim cache3 As New _UsersListClass3
+        Dim users As New List(Of _UsersList2) From {New _UsersList2 With {.UserID = 1, .UserName = "Alice"}}
+        Dim users3 As New List(Of _UsersList3) From {New _UsersList3 With {.UserID = 1, .UserName = "Alice", .ProfileRulesID = 10}}
+        cache.SetUsers(users)
+        cache3.SetUsers(users3)
+        Dim stopAt = Now.AddSeconds(1)
+        Dim writer = Task.Run(Sub()
+                                  Do While Now < stopAt
+                                      cache.SetUsers(users)
+                                      cache3.SetUsers(users3)
+                                  Loop
+                              End Sub)
+
+        Do While Now < stopAt
+            Assert.Equal(1, cache.GetUserIDByUserName("Alice"))
+            Assert.Equal(10, cache3.GetProfileRulesIDFromUserID(1))
+        Loop
+        writer.Wait()
+    End Sub
 End Class

@@ -110,7 +110,7 @@ namespace update
                                     {
                                     }
                                 }
-                                if (iAttempt >= 10)
+                                if (iAttempt >= 10 && ServicePID != 0)
                                 {
                                     Log.Write("Failed to kill SPMService");
                                     Proceed = false;
@@ -172,7 +172,7 @@ namespace update
                                     {
                                     }
                                 }
-                                if (iAttempt >= 10)
+                                if (iAttempt >= 10 && ClientPID != 0)
                                 {
                                     Log.Write("Failed to kill SPMClient");
                                     Proceed = false;
@@ -253,6 +253,7 @@ namespace update
                                     catch (Exception ex)
                                     {
                                         Log.Write("Step4-1: " + ex.Message);
+                                        Proceed = false;
                                     }
                                 }
                             }
@@ -261,15 +262,20 @@ namespace update
                     catch (Exception ex)
                     {
                         Log.Write("Step4:" + ex.Message);
+                        Proceed = false;
                     }
-                    Log.Write("Removing temporary files");
-                    try
+                    // Temp stays when a file could not be moved, so the next update can finish.
+                    if (Proceed)
                     {
-                        System.IO.Directory.Delete(My.MyProject.Application.Info.DirectoryPath + "\\Temp", true);
-                    }
-                    catch (Exception ex)
-                    {
-                        Log.Write("Step5:" + ex.Message);
+                        Log.Write("Removing temporary files");
+                        try
+                        {
+                            System.IO.Directory.Delete(My.MyProject.Application.Info.DirectoryPath + "\\Temp", true);
+                        }
+                        catch (Exception ex)
+                        {
+                            Log.Write("Step5:" + ex.Message);
+                        }
                     }
                 }
 

@@ -74,6 +74,20 @@ namespace update.Tests
 		}
 
 		[Fact]
+		public void AFailedMoveKeepsTheNewFiles()
+		{
+			string folder = MakeProductFolder();
+			Directory.CreateDirectory(Path.Combine(folder, "Temp", "plugins"));
+			File.WriteAllText(Path.Combine(folder, "Temp", "plugins", "new.dll"), "plugin");
+
+			string log = RunUpdate(folder, "1");
+
+			Assert.Contains("Step4-1", log);
+			Assert.Equal("plugin", File.ReadAllText(Path.Combine(folder, "Temp", "plugins", "new.dll")));
+			Assert.Equal("Running", File.ReadAllText(Path.Combine(folder, "SPMService.status")));
+		}
+
+		[Fact]
 		public void AnotherActionOnlyLogsIt()
 		{
 			string folder = MakeProductFolder();

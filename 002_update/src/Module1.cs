@@ -1,13 +1,9 @@
 using Microsoft.VisualBasic;
-using Microsoft.VisualBasic.CompilerServices;
 using System;
 using System.Collections.Generic;
 using System.Diagnostics;
 using System.IO;
-using System.Linq;
-using System.Security;
 using System.Security.AccessControl;
-using System.Security.Cryptography.X509Certificates;
 using System.Security.Principal;
 using System.ServiceProcess;
 using System.Threading;
@@ -24,7 +20,7 @@ namespace update
             Log = new UpdateLog(GetAppDataPath() + "\\LogUpdate.txt");
             int Action = checked((int)Math.Round(Conversion.Val(Environment.GetCommandLineArgs()[1])));
 
-            Log.Write("Param: " + Conversions.ToString(Action));
+            Log.Write("Param: " + Action);
 
             try
             {
@@ -42,8 +38,8 @@ namespace update
                 int Attempts = 0;
                 do
                 {
-                    Attempts = checked(Attempts + 1);
-                    Log.Write("Stop service attempt #" + Conversions.ToString(Attempts));
+                    Attempts++;
+                    Log.Write("Stop service attempt #" + Attempts);
                     try
                     {
                         ServiceController service = new ServiceController("SPMService");
@@ -79,11 +75,11 @@ namespace update
                     int iAttempt = 0;
                     while (true)
                     {
-                        iAttempt = checked(iAttempt + 1);
-                        Log.Write("Kill service attempt #" + Conversions.ToString(iAttempt));
+                        iAttempt++;
+                        Log.Write("Kill service attempt #" + iAttempt);
                         try
                         {
-                            int ServicePID = 0;
+                            int ServicesFound = 0;
                             try
                             {
                                 Process[] pList = Process.GetProcesses();
@@ -92,7 +88,7 @@ namespace update
                                     Process p = pList[i];
                                     try
                                     {
-                                        if (Operators.CompareString(p.ProcessName.ToLower(), "spmservice", false) == 0)
+                                        if (p.ProcessName.ToLower() == "spmservice")
                                         {
                                             try
                                             {
@@ -103,20 +99,20 @@ namespace update
                                             {
                                                 Log.Write("Step2-0: " + ex.Message);
                                             }
-                                            ServicePID = checked(ServicePID + 1);
+                                            ServicesFound++;
                                         }
                                     }
-                                    catch (Exception ex)
+                                    catch (Exception)
                                     {
                                     }
                                 }
-                                if (iAttempt >= 10 && ServicePID != 0)
+                                if (iAttempt >= 10 && ServicesFound != 0)
                                 {
                                     Log.Write("Failed to kill SPMService");
                                     Proceed = false;
                                     break;
                                 }
-                                if (ServicePID == 0)
+                                if (ServicesFound == 0)
                                 {
                                     break;
                                 }
@@ -141,11 +137,11 @@ namespace update
                     int iAttempt = 0;
                     while (true)
                     {
-                        iAttempt = checked(iAttempt + 1);
-                        Log.Write("Kill clients attempt #" + Conversions.ToString(iAttempt));
+                        iAttempt++;
+                        Log.Write("Kill clients attempt #" + iAttempt);
                         try
                         {
-                            int ClientPID = 0;
+                            int ClientsFound = 0;
                             try
                             {
                                 Process[] pList = Process.GetProcesses();
@@ -154,7 +150,7 @@ namespace update
                                     Process p = pList[i];
                                     try
                                     {
-                                        if (Operators.CompareString(p.ProcessName.ToLower(), "spmclient", false) == 0)
+                                        if (p.ProcessName.ToLower() == "spmclient")
                                         {
                                             try
                                             {
@@ -165,20 +161,20 @@ namespace update
                                             {
                                                 Log.Write("Step3-0: " + ex.Message);
                                             }
-                                            ClientPID = checked(ClientPID + 1);
+                                            ClientsFound++;
                                         }
                                     }
-                                    catch (Exception ex)
+                                    catch (Exception)
                                     {
                                     }
                                 }
-                                if (iAttempt >= 10 && ClientPID != 0)
+                                if (iAttempt >= 10 && ClientsFound != 0)
                                 {
                                     Log.Write("Failed to kill SPMClient");
                                     Proceed = false;
                                     break;
                                 }
-                                if (ClientPID == 0)
+                                if (ClientsFound == 0)
                                 {
                                     break;
                                 }
@@ -233,7 +229,7 @@ namespace update
                             { 
                                 if( file.FullName.ToLower().Contains("vnc_server.exe") == false)
                                 {
-                                    string f = file.FullName.Substring(checked(file.FullName.LastIndexOf(Path.DirectorySeparatorChar + "Temp" + Path.DirectorySeparatorChar) + Strings.Len("\\Temp\\")));
+                                    string f = file.FullName.Substring(file.FullName.LastIndexOf(Path.DirectorySeparatorChar + "Temp" + Path.DirectorySeparatorChar) + "\\Temp\\".Length);
                                     try
                                     {
                                         if (System.IO.File.Exists(My.MyProject.Application.Info.DirectoryPath + "\\" + f))
@@ -296,12 +292,12 @@ namespace update
 
         public static void EnumerateFiles(string sFullPath, List<FileInfo> fileInfoList)
         {
-            DirectoryInfo Path = null;
+            DirectoryInfo Folder = null;
             System.IO.FileInfo[] Archivos = null;
 
             try
             {
-                if (Operators.CompareString(sFullPath, "", false) == 0)
+                if (string.IsNullOrEmpty(sFullPath))
                 {
                     return;
                 }
@@ -309,20 +305,20 @@ namespace update
 
                 try
                 {
-                    Path = new System.IO.DirectoryInfo(sFullPath);
+                    Folder = new System.IO.DirectoryInfo(sFullPath);
                 }
-                catch (Exception ex)
+                catch (Exception)
                 {
                     Log.Write("Failed to get DirectoryInfo");
                 }
 
-                if (Path != null)
+                if (Folder != null)
                 {
                     try
                     {
-                        Archivos = Path.GetFiles();
+                        Archivos = Folder.GetFiles();
                     }
-                    catch (Exception ex)
+                    catch (Exception)
                     {
                         Log.Write("Failed to getFiles");
                     }
@@ -334,7 +330,7 @@ namespace update
                             fileInfoList.Add(file);
                         }
 
-                        DirectoryInfo[] TheDirs = Path.GetDirectories();
+                        DirectoryInfo[] TheDirs = Folder.GetDirectories();
                         if (TheDirs == null || TheDirs.Length < 1)
                         {
                             return;
@@ -366,7 +362,7 @@ namespace update
                 c.SetAccessControl(d);
                 Result = true;
             }
-            catch (Exception ex)
+            catch (Exception)
             {
             }
             return Result;
@@ -380,7 +376,7 @@ namespace update
                 string appname = "SPM";
                 Result = System.Environment.GetFolderPath(System.Environment.SpecialFolder.CommonApplicationData) + "\\" + appname; 
             }
-            catch (Exception ex)
+            catch (Exception)
             { }
             return Result;
         }

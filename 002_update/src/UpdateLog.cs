@@ -1,5 +1,4 @@
 using Microsoft.VisualBasic;
-using Microsoft.VisualBasic.CompilerServices;
 using System;
 using System.Diagnostics;
 using System.IO;
@@ -20,10 +19,10 @@ namespace update
                 string path = System.IO.Path.GetDirectoryName(FileName);
                 if (System.IO.Directory.Exists(path) == false)
                 {
-                    Microsoft.VisualBasic.FileSystem.MkDir(path);
+                    System.IO.Directory.CreateDirectory(path);
                 }
             }
-            catch (Exception ex)
+            catch (Exception)
             {
             }
             FileVersionInfo versionInfo = System.Diagnostics.FileVersionInfo.GetVersionInfo(Assembly.GetExecutingAssembly().Location);
@@ -35,14 +34,14 @@ namespace update
         public void Write(string sText)
         {
             sText = Strings.Replace(sText, "REDACTED_SECRET", "", 1, -1, CompareMethod.Binary);
-            if (Operators.CompareString(sText, "", false) != 0 & Operators.CompareString(LogFile, "", false) != 0)
+            if (!string.IsNullOrEmpty(sText) && !string.IsNullOrEmpty(LogFile))
             {
                 try
                 {
-                    System.IO.File.AppendAllText(LogFile ,"[" + DateAndTime.Now.ToString("yyyy-MM-dd HH:mm:ss") + "]\t" + sText + Constants.vbNewLine);
+                    System.IO.File.AppendAllText(LogFile ,"[" + DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss") + "]\t" + sText + Constants.vbNewLine);
                     Module1.GrantAccess(LogFile);
                 }
-                catch (Exception ex)
+                catch (Exception)
                 {
 
                 }

@@ -1,6 +1,5 @@
 using System.Collections.Generic;
 using Microsoft.VisualBasic.CompilerServices;
-using System.Runtime.CompilerServices;
 using System.Threading;
 namespace FileFilter
 {
@@ -173,42 +172,36 @@ namespace FileFilter
 		}
 		internal FileFilterModule._GetProcessUserResult GetUserByProcessID(int ProcessID)
 		{
-			FileFilterModule._GetProcessUserResult result;
 			if (this.Items == null || this.Items.Count == 0)
 			{
-				result = null;
+				return null;
 			}
-			else
+			try
 			{
-				try
+				this.cacheLock.EnterReadLock();
+				// Find returns the earliest added entry for a process ID, because Add keeps
+				// duplicates.
+				FileFilterModule._GetProcessUserResult item = this.Items.Find(m => m.ProcessID == ProcessID);
+				if (item != null)
 				{
-					this.cacheLock.EnterReadLock();
-					// Find returns the earliest added entry for a process ID, because Add keeps
-					// duplicates.
-					FileFilterModule._GetProcessUserResult item = this.Items.Find((FileFilterModule._GetProcessUserResult m) => m.ProcessID == ProcessID);
-					if (item != null)
+					// A copy is returned so callers can change it without touching the cached
+					// entry after the read lock is released.
+					return new FileFilterModule._GetProcessUserResult
 					{
-						// A copy is returned so callers can change it without touching the cached
-						// entry after the read lock is released.
-						result = new FileFilterModule._GetProcessUserResult
-						{
-							ProcessID = item.ProcessID,
-							ProcName = item.ProcName,
-							SID = item.SID,
-							UserName = item.UserName
-						};
-						return result;
-					}
+						ProcessID = item.ProcessID,
+						ProcName = item.ProcName,
+						SID = item.SID,
+						UserName = item.UserName
+					};
 				}
-				finally
-				{
-					this.cacheLock.ExitReadLock();
-				}
-				// An empty cache or a process ID with no entry gives null, so callers must check
-				// for it.
-				result = null;
 			}
-			return result;
+			finally
+			{
+				this.cacheLock.ExitReadLock();
+			}
+			// An empty cache or a process ID with no entry gives null, so callers must check
+			// for it.
+			return null;
 		}
 		internal void RemoveAll()
 		{
@@ -268,7 +261,7 @@ namespace FileFilter
 				// Passing false to CompareString compares in binary mode, so file names match only
 				// with the same case. An entry is found only when both the name and the action
 				// type match.
-				if (this.Items.Find((FileFilterModule._RulesSkipFilenames m) => m.ActionType == actiontype && Operators.CompareString(m.Filename, filename, false) == 0) != null)
+				if (this.Items.Find(m => m.ActionType == actiontype && Operators.CompareString(m.Filename, filename, false) == 0) != null)
 				{
 					result = true;
 				}

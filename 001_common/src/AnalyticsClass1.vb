@@ -8,7 +8,7 @@ Imports System.Runtime.Serialization
     ''' </summary>
     Public ReadOnly Property ComparsionDifference As Integer
         Get
-            Return CType(CInt((Value - ValueAvg)) / IIf(ValueAvg > 0, ValueAvg, 1) * 100, Integer)
+            Return CType((Value - ValueAvg) / IIf(ValueAvg > 0, ValueAvg, 1) * 100, Integer)
         End Get
     End Property
     ''' <summary>

@@ -22,7 +22,7 @@ Public Class _Rule2ConditionObject
         If CheckText = "" Then Return False
         If Values Is Nothing OrElse Values.Count = 0 Then Return False
 
-        Dim CheckText0 = Trim(CheckText.ToLower)
+        Dim CheckTextLower = Trim(CheckText.ToLower)
         ' The word list is built once and shared by every value, and only when some value not
         ' starting with "~" still contains a space after trimming. Otherwise Nothing is passed and
         ' no words are split out.
@@ -37,9 +37,9 @@ Public Class _Rule2ConditionObject
 
             ' Both sides are lowercased and trimmed, so matching ignores case and outer spaces.
             ' For example, " Secret " matches "TOP SECRET".
-            Dim aValue0 = Trim(aValue.ToLower)
+            Dim aValueLower = Trim(aValue.ToLower)
 
-            If CommonMethods.TextSearchNew(CheckText0, aValue0, CommonMethods.TextSearchNew_SearchMode.AutoMode, ct) Then Return True
+            If CommonMethods.TextSearchNew(CheckTextLower, aValueLower, CommonMethods.TextSearchNew_SearchMode.AutoMode, ct) Then Return True
         Next
 
         Return False

@@ -318,13 +318,13 @@ Public Module RecalcStats2Module
                             u.ClassToSave.NeutralTime = tmpActProd.Sum(Function(m) m.NeutralTime)
                             If debug Then Log.Write("debug 7")
                             'dayStart, dayEnd
-                            Dim maxAstDate As Date
+                            Dim firstActivityDate As Date
                             Using cm As New SqlClient.SqlCommand
                                 cm.Connection = cn
                                 ' Aggregates without GROUP BY always return exactly one row. With
                                 ' no activity all three columns are NULL, so DayStart and DayEnd
                                 ' stay unset and the row is not saved. The third column is the
-                                ' local date of the earliest activity, not of the latest.
+                                ' local date of the earliest activity.
                                 cm.CommandText = "SELECT TOP 1 MIN(a.DateTime), MAX(DATEADD(ss,a.ActiveTime,a.DateTime)),(CAST(DATEADD(mi,@gmtoffset,MIN(a.DateTime)) AS Date))
                                                 FROM Activity AS a
                                                 WHERE a.UserID=@userid AND (DATEADD(mi,@gmtoffset,a.DateTime) BETWEEN @datefrom AND @dateto)"
@@ -338,7 +338,7 @@ Public Module RecalcStats2Module
                                         ' the same minute offset as the window.
                                         If Not dr.IsDBNull(0) Then u.ClassToSave.DayStart = dr.GetDateTime(0).AddMinutes(u.GMTOffset)
                                         If Not dr.IsDBNull(1) Then u.ClassToSave.DayEnd = dr.GetDateTime(1).AddMinutes(u.GMTOffset)
-                                        If Not dr.IsDBNull(2) Then maxAstDate = dr.GetDateTime(2)
+                                        If Not dr.IsDBNull(2) Then firstActivityDate = dr.GetDateTime(2)
                                     Loop
                                 End Using
                             End Using
@@ -350,17 +350,14 @@ Public Module RecalcStats2Module
                             ' past 23:59:59, so 601 is subtracted. A zero hash marks an unset
                             ' DayEnd; the default Date gives it.
                             If u.ClassToSave.DayEnd.GetHashCode <> 0 Then
-                                If u.ClassToSave.DayEnd.Date > maxAstDate Then
-                                    Dim adjustedDay As New Date(maxAstDate.Year, maxAstDate.Month, maxAstDate.Day, 23, 59, 59)
-                                    Dim gmtOffset As Integer = 0
-                                    ' Despite its name this holds seconds, not an offset in
-                                    ' minutes.
-                                    gmtOffset = CInt(u.ClassToSave.DayEnd.Subtract(adjustedDay).TotalSeconds)
-                                    If u.UserID = 1053 Then Log.Write(u.ClassToSave.DayEnd & " " & maxAstDate & " " & gmtOffset)
-                                    If u.ClassToSave.ActiveTime > 0 Then u.ClassToSave.ActiveTime -= gmtOffset
-                                    If u.ClassToSave.NeutralTime > 0 Then u.ClassToSave.NeutralTime -= gmtOffset
-                                    If u.ClassToSave.ProductiveTime > 0 Then u.ClassToSave.ProductiveTime -= gmtOffset
-                                    If u.ClassToSave.UnproductiveTime > 0 Then u.ClassToSave.UnproductiveTime -= gmtOffset
+                                If u.ClassToSave.DayEnd.Date > firstActivityDate Then
+                                    Dim adjustedDay As New Date(firstActivityDate.Year, firstActivityDate.Month, firstActivityDate.Day, 23, 59, 59)
+                                    Dim secondsPastDay As Integer = CInt(u.ClassToSave.DayEnd.Subtract(adjustedDay).TotalSeconds)
+                                    If u.UserID = 1053 Then Log.Write(u.ClassToSave.DayEnd & " " & firstActivityDate & " " & secondsPastDay)
+                                    If u.ClassToSave.ActiveTime > 0 Then u.ClassToSave.ActiveTime -= secondsPastDay
+                                    If u.ClassToSave.NeutralTime > 0 Then u.ClassToSave.NeutralTime -= secondsPastDay
+                                    If u.ClassToSave.ProductiveTime > 0 Then u.ClassToSave.ProductiveTime -= secondsPastDay
+                                    If u.ClassToSave.UnproductiveTime > 0 Then u.ClassToSave.UnproductiveTime -= secondsPastDay
                                     If u.ClassToSave.ActiveTime < 0 Then u.ClassToSave.ActiveTime = 0
                                     If u.ClassToSave.NeutralTime < 0 Then u.ClassToSave.NeutralTime = 0
                                     If u.ClassToSave.ProductiveTime < 0 Then u.ClassToSave.ProductiveTime = 0
@@ -376,7 +373,7 @@ Public Module RecalcStats2Module
                     Next
                 Next
                 If debug Then Log.Write("debug 8")
-                Dim processedUsers As Integer
+                Dim recordsWritten As Integer
                 For Each _suau In _lstDornezoUsersAndUsers
                     For Each u In _suau.Users
                         'insert records
@@ -412,13 +409,13 @@ Public Module RecalcStats2Module
                                 cm.Parameters.AddWithValue("@GroupID", IIf(u.ClassToSave.GroupID <> "", u.ClassToSave.GroupID, DBNull.Value))
                                 cm.Parameters.AddWithValue("@IsWebsite", IIf(u.ClassToSave.IsWebsite, 1, 0))
                                 If debug Then Log.Write(u.UserID & " " & u.Date1 & " " & u.ClassToSave.DayStart & " " & u.ClassToSave.DayEnd)
-                                processedUsers += cm.ExecuteNonQuery()
+                                recordsWritten += cm.ExecuteNonQuery()
                             End Using
                         End If
                     Next
                 Next
                 ' Nothing is logged here when no row was written.
-                If processedUsers > 0 Then Log.Write("RecalcStats completed, " & processedUsers & " records written")
+                If recordsWritten > 0 Then Log.Write("RecalcStats completed, " & recordsWritten & " records written")
                 cn.Close()
             End Using
         Catch ex As Exception

@@ -115,7 +115,7 @@ Public Class ListviewRisks
                     If Not p = 0 Then
                         Dim Start As Integer
                         Dim Fin As Integer
-                        Dim Prefix2 As String = ""
+                        Dim Prefix As String = ""
                         Dim Suffix As String = ""
 
                         ' Worked example: 300 characters, 5-character keyword at p=120. Start=70
@@ -123,7 +123,7 @@ Public Class ListviewRisks
                         ' suffix. The excerpt is Mid(text, 70, 106), characters 70 to 175.
                         If p > TextBorder Then
                             Start = p - TextBorder
-                            Prefix2 = "... "
+                            Prefix = "... "
                         Else
                             Start = 1
                         End If
@@ -141,7 +141,7 @@ Public Class ListviewRisks
                         ' A non-positive span falls back to the first 100 characters, and short
                         ' text is left whole.
                         If Not Fin - Start <= 0 Then
-                            FullString = Prefix2 & Mid(FullString, Start, Fin - Start + 1) & Suffix
+                            FullString = Prefix & Mid(FullString, Start, Fin - Start + 1) & Suffix
                         ElseIf Not Len(FullString) <= TextBorder * 2 Then
                             FullString = Mid(FullString, 1, TextBorder * 2) & " ..."
                         End If

@@ -117,7 +117,7 @@ Public Module CommonMethods
         Try
             Dim typed As New Text.StringBuilder
             For Each c In Text
-                If c = ChrW(8) Then
+                If c = ControlChars.Back Then
                     If typed.Length > 0 Then typed.Length -= 1
                 Else
                     typed.Append(c)

@@ -26,13 +26,13 @@ Public Class DayStructureList2
 
     ''' <summary>
     ''' The hour range always ends on the next hour. For example, 14:37 gives "14:00 - 15:00", and
-    ''' hour 23 gives "23:00 - 24:00" because Hour2 does not wrap.
+    ''' hour 23 gives "23:00 - 24:00" because NextHour does not wrap.
     ''' </summary>
     Public ReadOnly Property DateTimeText As String
         Get
-            Dim Hour2 As Integer = DateTime.Hour + 1
+            Dim NextHour As Integer = DateTime.Hour + 1
 
-            Return Format(DateTime.Hour, "00") & ":00" & " - " & Format(Hour2, "00") & ":00"
+            Return Format(DateTime.Hour, "00") & ":00" & " - " & Format(NextHour, "00") & ":00"
         End Get
     End Property
 
